@@ -68,6 +68,9 @@ Public Class FormTests
         Pump(Function() Form.ListBox1.Items.Count >= 3)
 
         Assert.Equal({"<2>MPR<3>" & vbCrLf, "Send:[" & ChrW(2) & "MPR" & ChrW(3) & "]" & vbCrLf, "OK" & vbCrLf}, Listed())
+        ' Each listed line goes to the ComLog that Logging.ini names.
+        Dim log As String = Path.Combine(OYAKICHK.My.Application.Info.DirectoryPath, "ComLog-" & AdmLogs(T_wLog.ComLog).NowGeneration & ".log")
+        Assert.EndsWith(") OK", File.ReadAllLines(log).Last())
     End Sub
 
     <Fact>
