@@ -40,7 +40,7 @@ Public Class LoggingTests
         Assert.True(first.Success, lines(0))
         Assert.Equal(Today.ToString("d"), first.Groups(1).Value)
         Dim utc As New TimeSpan(CInt(first.Groups(2).Value), CInt(first.Groups(3).Value), 0)
-        Assert.InRange((Date.UtcNow.TimeOfDay - utc).TotalMinutes Mod (24 * 60), 0, 2)
+        Assert.InRange(((Date.UtcNow.TimeOfDay - utc).TotalMinutes + 24 * 60) Mod (24 * 60), 0, 2)
         Assert.EndsWith("(" & (CInt(first.Groups(4).Value) + 1) & ") OK", lines(1))
     End Sub
 
