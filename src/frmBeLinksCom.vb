@@ -314,9 +314,9 @@ Public Class frmBeLinksCom
 
     Private Sub DoRSOpen()
         G_ConnectRS232C_Port = Me.txtComm.Text
-        G_RS232CBaudRate = CInt(Me.txtBaudRate.Text)
 
         Try
+            G_RS232CBaudRate = CInt(Me.txtBaudRate.Text)
             SerialPort1.PortName = G_ConnectRS232C_Port
             SerialPort1.BaudRate = G_RS232CBaudRate
             SerialPort1.DataBits = G_RS232CDataBits
@@ -520,16 +520,16 @@ Public Class frmBeLinksCom
         Call DoDispData(sMsg + vbCrLf)
     End Sub
     ''' <summary>
-    ''' Bytes below 0x20 are shown as hex in angle brackets, so a frame STX "MPR" ETX is listed as
+    ''' Characters below 0x20 are shown as hex in angle brackets, so a frame STX "MPR" ETX is listed as
     ''' "&lt;2&gt;MPR&lt;3&gt;".
     ''' </summary>
     Public Sub DoDispSendRecvText(ByVal sMsg1 As String)
         Dim sMsg As String
         Dim i As Long
-        Dim c As Byte
+        Dim c As Integer
         sMsg = ""
         For i = 1 To sMsg1.Length
-            c = Microsoft.VisualBasic.Asc(Mid$(sMsg1, i, 1))
+            c = Microsoft.VisualBasic.AscW(Mid$(sMsg1, i, 1))
             If c < &H20 Then
                 sMsg = sMsg & "<" & Hex(c) & ">"
             Else
@@ -677,7 +677,6 @@ Public Class frmBeLinksCom
 
     Private Sub BtnAutoGTDM_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnAutoGTDM.Click
         'ボタン押下でタイマー処理起動
-        BtnAutoGTDM.Enabled = False
         If tmrAuto.Enabled = True Then
             tmrAuto.Enabled = False
             Loc_TMRAUTO_Cnt = 0
@@ -699,7 +698,6 @@ Public Class frmBeLinksCom
             Exit Sub
         End If
 
-        BtnAutoGTDM.Enabled = False
         Loc_TMRAUTO_Cnt = 0
         btnGTDM.PerformClick()
     End Sub

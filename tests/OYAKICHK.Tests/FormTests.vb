@@ -105,6 +105,11 @@ Public Class FormTests
     Public Sub TypedCommandIsTrimmedAndFramed()
         Form.txtSendData1.Text = "  ABC "
         Assert.Equal(Frame("ABC"), Received(Form.btnSend1))
+
+        ' A double-byte character is listed as it was typed.
+        Form.txtSendData1.Text = "あ"
+        Received(Form.btnSend1)
+        Assert.Contains("<2>あ<3>" & vbCrLf, Listed())
     End Sub
 
     <Fact>
@@ -123,6 +128,10 @@ Public Class FormTests
 
         Assert.Equal(60, sentAt)
         Assert.Equal(Frame("GTDM"), ReadUnit())
+
+        ' A second click stops it.
+        Form.BtnAutoGTDM.PerformClick()
+        Assert.False(Form.tmrAuto.Enabled)
     End Sub
 
     <Fact>
@@ -147,5 +156,10 @@ Public Class FormTests
         Assert.Equal("<2>MPR<3>" & vbCrLf, Listed()(1))
         Assert.StartsWith("DoRSOpen:", Listed()(2))
         Assert.StartsWith("DoSendRS232C:", Listed()(3))
+
+        ' A baud rate that is no number is listed too.
+        Form.txtBaudRate.Text = ""
+        Form.Button1.PerformClick()
+        Assert.StartsWith("DoRSOpen:", Listed()(5))
     End Sub
 End Class
