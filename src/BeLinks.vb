@@ -200,9 +200,9 @@ Module BeLinks
                             Nokori_Mn = 0
                             Nokori_Sc = 0
 
-                            ' These take strDmn_Dat and strYosk_Dmn as they are held now, not
-                            ' fields from this message.
-                            DMPW = Val(strDmn_Dat)
+                            ' This takes strYosk_Dmn as it is held now, not a field from this
+                            ' message.
+                            DMPW = Val(strDmnd_Data)
                             Total_Pwr = Val(strTotal_Pwr)
                             Yosk_Dmn = Val(strYosk_Dmn)
                             Max_Dmn = Val(strMAX_DMN)

@@ -214,6 +214,7 @@ Module KSPBAS1
         oExt = ""
 
         mPos = InStrRev(istrFullPath, ".")
+        If mPos < InStrRev(istrFullPath, "\") Then mPos = 0
         If mPos > 0 Then
             If mPos = istrFullPath.Length Then
                 oExt = ""
@@ -308,14 +309,14 @@ Module KSPBAS1
         If QuoteLoc >= Loc And QuoteLoc <= NextCol Then
             'クオテーションがあるので、次のクオテーションを探す。
             QuoteLoc = QuoteLoc + 1
-            If QuoteLoc < Len(lin) Then
+            If QuoteLoc <= Len(lin) Then
                 'ダブルコートの次を見つける。
                 'ダブルコートがブランク""の時には、EndQLoc=QuoteLoc
                 EndQLoc = InStr(QuoteLoc, lin, """")
                 If EndQLoc = QuoteLoc Then
                     Out = ""
                 End If
-                If EndQLoc > QuoteLoc Then
+                If EndQLoc >= QuoteLoc Then
                     '以下は、XXXXX"" ABC,などのケース
                     Out = Mid$(lin, QuoteLoc, EndQLoc - QuoteLoc)
                     Loc = EndQLoc + 1
@@ -603,6 +604,7 @@ Module KSPBAS1
                 PrintLine(FP, sContents)
                 FileClose(FP)
             Catch expr As Exception
+                FileClose(FP)
                 RC = -11
             End Try
 
@@ -689,7 +691,7 @@ Module KSPBAS1
 
             If ((intYear Mod 100) = 0) Then
 
-                If ((intYear Mod 2000) = 0) Then
+                If ((intYear Mod 400) = 0) Then
                     KSPIsLeapYear = True
                 Else
                     KSPIsLeapYear = False

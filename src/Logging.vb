@@ -11,7 +11,7 @@ Module Logging
     Public Structure T_AdmLogs
         Dim IDName As String                'LogID名
         Dim FileName As String              'ログファイル名
-        Dim Filesize As Integer             '１ログファイルの最大規定サイズ
+        Dim Filesize As Long                '１ログファイルの最大規定サイズ
         Dim FileGeneration As Short         '世代数
         Dim NowGeneration As Short          '今現在の世代数
     End Structure
@@ -77,7 +77,7 @@ Module Logging
     '*********
     Public Sub ReadLoggingIni()
         Dim ReturnCode As Short     'GetPrivatePro..関数の戻り値
-        Dim LogSize As Integer      '１ログのサイズ
+        Dim LogSize As Long         '１ログのサイズ
         Dim FileLine, LogIDCount, LogGeneration As Short
         Dim fIniName As String
         Dim StrWk As New StringBuilder(256)
@@ -200,6 +200,7 @@ ErrorExit:
         With FSO
             If Not .fileExists(LogFileName) Then
                 TextFile = .createtextfile(LogFileName)
+                TextFile.Close()
                 FSO = Nothing
                 TextFile = Nothing
             End If
@@ -263,7 +264,7 @@ ErrorLog:
         Exit Sub
 
 exit1:
-        Resume Next
+        Exit Sub
 
     End Sub
 
@@ -292,7 +293,7 @@ ErrorWriteIni:
     '*********   名称：UnitToNum
     '*********   機能：単位を数値に変換
     '*********
-    Private Function UnitToNum(ByRef Unit As String) As Integer
+    Private Function UnitToNum(ByRef Unit As String) As Long
 
         ' Only the one-letter units B, K, M and G are matched. Any other length gives 1024, and
         ' any other single letter leaves the result 0.
@@ -305,7 +306,7 @@ ErrorWriteIni:
                 ElseIf Unit = "M" Then
                     UnitToNum = 1024 * 1024
                 ElseIf Unit = "G" Then
-                    UnitToNum = 1072693248
+                    UnitToNum = 1024 * 1024 * 1024
                 End If
             Case Else
                 UnitToNum = 1024

@@ -249,13 +249,12 @@ err_:
         Dim m_XSec2 As String
         Dim m_RetVal As String
 
-        m_XMin1 = DoGetTimeFormatForSec(2, iSec1)
+        m_XMin1 = iSec1 \ 60
         m_XSec1 = DoGetTimeFormatForSec(3, iSec1)
-        m_XMin2 = DoGetTimeFormatForSec(2, iSec2)
+        m_XMin2 = iSec2 \ 60
         m_XSec2 = DoGetTimeFormatForSec(3, iSec2)
 
-        ' Val drops the leading zero of the minutes only. Hours are never shown, so 125 and 3725
-        ' seconds both print as "2:05".
+        ' The minutes count the hours in, so 125 seconds prints as "2:05" and 3725 as "62:05".
         m_RetVal = Format(Val(m_XMin1), "0") _
             + ":" + m_XSec1 + _
             "/" + _
@@ -620,9 +619,9 @@ err_:
         Dim exePath As String = "format"
         Dim ret As String
 
-        ' sDrive is passed as the whole argument string of format, with the window hidden, and
-        ' this call blocks until format exits.
-        ret = DoProcessSet(exePath, True, sDrive)
+        ' sDrive is passed as the whole argument string of format. The window is shown so that
+        ' format's questions can be answered, and this call blocks until format exits.
+        ret = DoProcessSet(exePath, False, sDrive)
 
 done_:
         On Error GoTo 0
@@ -666,8 +665,6 @@ err_:
         Else
             tRet = 1
         End If
-
-        tRet = 1    ' テスト
 
         lRet = tRet
 
@@ -842,9 +839,9 @@ err_:
 
         Dim ci As System.Globalization.CultureInfo = New System.Globalization.CultureInfo("ja-JP")
         ' With JapaneseCalendar, "yy" is the year within the era of tday, not the Gregorian year.
-        ' The "H" is fixed text added in front.
+        ' The era's initial goes in front: M, T, S, H or R.
         ci.DateTimeFormat.Calendar = New System.Globalization.JapaneseCalendar
-        Return "H" + tday.ToString("yy/MM/dd", ci)
+        Return Mid("MTSHR", ci.DateTimeFormat.Calendar.GetEra(tday), 1) + tday.ToString("yy/MM/dd", ci)
 
     End Function
 
@@ -852,7 +849,7 @@ err_:
 
         Dim ci As System.Globalization.CultureInfo = New System.Globalization.CultureInfo("ja-JP")
         ci.DateTimeFormat.Calendar = New System.Globalization.JapaneseCalendar
-        Return "H" + tday.ToString("yy年MM月dd日", ci)
+        Return Mid("MTSHR", ci.DateTimeFormat.Calendar.GetEra(tday), 1) + tday.ToString("yy年MM月dd日", ci)
 
     End Function
 

@@ -73,7 +73,7 @@ Public Class LoggingTests
                "[E]", "FileName=TestE", "LogUnit=X", "LogSize=9",
                "[F]", "FileName=TestF", "LogSize=5")
 
-        Assert.Equal({1024, 2 * 1024 * 1024, 3 * 1024, 7, 0, 5 * 1024}, AdmLogs.Skip(1).Take(6).Select(Function(log) log.Filesize))
+        Assert.Equal({1024, 2 * 1024 * 1024, 3 * 1024, 7, 0, 5 * 1024}, AdmLogs.Skip(1).Take(6).Select(Function(log) CInt(log.Filesize)))
         Assert.Equal({1, 3, 1, 1, 1, 1}, AdmLogs.Skip(1).Take(6).Select(Function(log) CInt(log.NowGeneration)))
         Assert.Equal("", AdmLogs(7).FileName)
     End Sub
