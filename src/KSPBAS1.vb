@@ -54,7 +54,7 @@ Module KSPBAS1
         Dim RC As Integer = 0
         Dim mPos As Integer
 
-        Dim mStr, mWrk As String
+        Dim mStr As String
 
         G_KSPSTRWRK_Cnt = 0
         mStr = sDir
@@ -135,7 +135,7 @@ Module KSPBAS1
 
         Dim RC As Integer = 0
         Dim i As Integer
-        Dim wStr, [cStr], StrNow As String
+        Dim wStr As String
 
         RC = KSPDoSplitDir(sFileFullPath)
         ' Needs at least a drive, one folder and a file. "C:\f.txt" has Cnt=2, makes nothing and
@@ -152,14 +152,11 @@ Module KSPBAS1
                         wStr = wStr + "\" + G_KSPSTRWRK(i)
                     End If
                     '作業用ディレクトリが存在しないときディレクトリを作る
-                    [cStr] = ""
-                    If System.IO.Directory.Exists([cStr]) = True Then
+                    If System.IO.Directory.Exists(wStr) = True Then
                         '存在する⇒何もしない
                     Else
                         '存在しない⇒作成
                         Try
-                            ' CreateDirectory does nothing for a folder that already exists, so
-                            ' existing levels pass.
                             System.IO.Directory.CreateDirectory(wStr)
                         Catch ex As Exception
                             RC = -3
@@ -178,7 +175,6 @@ Module KSPBAS1
 
         Dim RC As Integer = 0
         Dim iPath, iFile, iExt As String
-        Dim wStr, [cStr], StrNow As String
 
         iPath = ""
         iFile = ""
@@ -274,7 +270,7 @@ Module KSPBAS1
     ''' </summary>
     Public Function KspGetField(ByRef Loc As Integer, ByVal lin As String) As String
 
-        Dim CRC, Out As String
+        Dim Out As String
         Dim NextCol, QuoteLoc, EndQLoc As Integer
 
         Out = ""
@@ -381,7 +377,6 @@ Module KSPBAS1
     Public Function KSPFileSize(ByVal sFullPath As String) As Long
 
         Dim RC As Long
-        Dim filesi As Integer
 
         RC = 0
         Try
