@@ -74,7 +74,7 @@ Module BeLinks
                 ' A frame longer than 1000 characters, or an STX arriving mid-frame, discards
                 ' everything so far and returns to idle. The STX that triggers this does not start
                 ' a new frame; receiving resumes only at the next STX.
-                If (varBuffer = ChrW(&H2)) Or (Rx_Cntr > 1000) Then
+                If (varBuffer = ChrW(&H2)) Or (Rx_Cntr > GC_MAX_RCVSTR) Then
                     strRxData = ""
                     Rxmode_1 = 0
                     Rx_Cntr = 0
