@@ -5,7 +5,7 @@ Imports System.IO.Path
 Imports System.Text
 
 ''' <summary>
-''' Most routines catch their own errors, log them at level 2 and return a default instead of
+''' Most routines catch their own errors, log them to ErrLog and return a default instead of
 ''' throwing.
 ''' </summary>
 Module ModSub
@@ -105,7 +105,7 @@ done_:
 err_:
         G_MyFunction = System.Reflection.MethodBase.GetCurrentMethod.Name
         G_MyClass = ""
-        Call Logging.Write_Logging(2, _
+        Call Logging.Write_Logging(T_wLog.ErrLog, _
         "Error:" + G_MyClass + "_" + G_MyFunction + ":" + Err.Description)
 
         Resume done_
@@ -129,7 +129,7 @@ done_:
 err_:
         G_MyFunction = System.Reflection.MethodBase.GetCurrentMethod.Name
         G_MyClass = ""
-        Call Logging.Write_Logging(2, _
+        Call Logging.Write_Logging(T_wLog.ErrLog, _
         "Error:" + G_MyClass + "_" + G_MyFunction + ":" + Err.Description)
 
         Resume done_
@@ -181,7 +181,7 @@ done_:
 err_:
         G_MyFunction = System.Reflection.MethodBase.GetCurrentMethod.Name
         G_MyClass = ""
-        Call Logging.Write_Logging(2, _
+        Call Logging.Write_Logging(T_wLog.ErrLog, _
         "Error:" + G_MyClass + "_" + G_MyFunction + ":" + Err.Description)
 
         ' Resume clears the error and jumps to done_. Return exits before done_, so done_ is
@@ -204,7 +204,7 @@ done_:
 err_:
         G_MyFunction = System.Reflection.MethodBase.GetCurrentMethod.Name
         G_MyClass = ""
-        Call Logging.Write_Logging(2, _
+        Call Logging.Write_Logging(T_wLog.ErrLog, _
         "Error:" + G_MyClass + "_" + G_MyFunction + ":" + Err.Description)
 
         Resume done_
@@ -232,7 +232,7 @@ done_:
 err_:
         G_MyFunction = System.Reflection.MethodBase.GetCurrentMethod.Name
         G_MyClass = ""
-        Call Logging.Write_Logging(2, _
+        Call Logging.Write_Logging(T_wLog.ErrLog, _
         "Error:" + G_MyClass + "_" + G_MyFunction + ":" + Err.Description)
 
         Resume done_
@@ -269,7 +269,7 @@ done_:
 err_:
         G_MyFunction = System.Reflection.MethodBase.GetCurrentMethod.Name
         G_MyClass = ""
-        Call Logging.Write_Logging(2, _
+        Call Logging.Write_Logging(T_wLog.ErrLog, _
         "Error:" + G_MyClass + "_" + G_MyFunction + ":" + Err.Description)
 
         Resume done_
@@ -289,7 +289,7 @@ done_:
 err_:
         G_MyFunction = System.Reflection.MethodBase.GetCurrentMethod.Name
         G_MyClass = ""
-        Call Logging.Write_Logging(2, _
+        Call Logging.Write_Logging(T_wLog.ErrLog, _
         "Error:" + G_MyClass + "_" + G_MyFunction + ":" + Err.Description)
 
         Resume done_
@@ -311,7 +311,7 @@ done_:
 err_:
         G_MyFunction = System.Reflection.MethodBase.GetCurrentMethod.Name
         G_MyClass = ""
-        Call Logging.Write_Logging(2, _
+        Call Logging.Write_Logging(T_wLog.ErrLog, _
         "Error:" + G_MyClass + "_" + G_MyFunction + ":" + Err.Description)
 
         Resume done_
@@ -334,7 +334,7 @@ done_:
 err_:
         G_MyFunction = System.Reflection.MethodBase.GetCurrentMethod.Name
         G_MyClass = ""
-        Call Logging.Write_Logging(2, _
+        Call Logging.Write_Logging(T_wLog.ErrLog, _
         "Error:" + G_MyClass + "_" + G_MyFunction + ":" + Err.Description)
 
         Resume done_
@@ -361,7 +361,7 @@ done_:
 err_:
         G_MyFunction = System.Reflection.MethodBase.GetCurrentMethod.Name
         G_MyClass = ""
-        Call Logging.Write_Logging(2, _
+        Call Logging.Write_Logging(T_wLog.ErrLog, _
         "Error:" + G_MyClass + "_" + G_MyFunction + ":" + Err.Description)
 
         Resume done_
@@ -397,7 +397,7 @@ done_:
 err_:
         G_MyFunction = System.Reflection.MethodBase.GetCurrentMethod.Name
         G_MyClass = ""
-        Call Logging.Write_Logging(2, _
+        Call Logging.Write_Logging(T_wLog.ErrLog, _
         "Error:" + G_MyClass + "_" + G_MyFunction + ":" + Err.Description)
 
         Resume done_
@@ -448,7 +448,7 @@ done_:
 err_:
         G_MyFunction = System.Reflection.MethodBase.GetCurrentMethod.Name
         G_MyClass = ""
-        Call Logging.Write_Logging(2, _
+        Call Logging.Write_Logging(T_wLog.ErrLog, _
         "Error:" + G_MyClass + "_" + G_MyFunction + ":" + Err.Description)
 
         Resume done_
@@ -487,7 +487,7 @@ done_:
 err_:
         G_MyFunction = System.Reflection.MethodBase.GetCurrentMethod.Name
         G_MyClass = ""
-        Call Logging.Write_Logging(2, _
+        Call Logging.Write_Logging(T_wLog.ErrLog, _
         "Error:" + G_MyClass + "_" + G_MyFunction + ":" + Err.Description)
 
         Resume done_
@@ -514,7 +514,7 @@ done_:
 err_:
         G_MyFunction = System.Reflection.MethodBase.GetCurrentMethod.Name
         G_MyClass = ""
-        Call Logging.Write_Logging(2, _
+        Call Logging.Write_Logging(T_wLog.ErrLog, _
         "Error:" + G_MyClass + "_" + G_MyFunction + ":" + Err.Description)
 
         Resume done_
@@ -537,7 +537,7 @@ done_:
 err_:
         G_MyFunction = System.Reflection.MethodBase.GetCurrentMethod.Name
         G_MyClass = ""
-        Call Logging.Write_Logging(2, _
+        Call Logging.Write_Logging(T_wLog.ErrLog, _
         "Error:" + G_MyClass + "_" + G_MyFunction + ":" + Err.Description)
 
         Resume done_
@@ -560,7 +560,7 @@ done_:
 err_:
         G_MyFunction = System.Reflection.MethodBase.GetCurrentMethod.Name
         G_MyClass = ""
-        Call Logging.Write_Logging(2, _
+        Call Logging.Write_Logging(T_wLog.ErrLog, _
         "Error:" + G_MyClass + "_" + G_MyFunction + ":" + Err.Description)
 
         Resume done_
@@ -583,7 +583,7 @@ done_:
 err_:
         G_MyFunction = System.Reflection.MethodBase.GetCurrentMethod.Name
         G_MyClass = ""
-        Call Logging.Write_Logging(2, _
+        Call Logging.Write_Logging(T_wLog.ErrLog, _
         "Error:" + G_MyClass + "_" + G_MyFunction + ":" + Err.Description)
 
         Resume done_
@@ -606,7 +606,7 @@ done_:
 err_:
         G_MyFunction = System.Reflection.MethodBase.GetCurrentMethod.Name
         G_MyClass = ""
-        Call Logging.Write_Logging(2, _
+        Call Logging.Write_Logging(T_wLog.ErrLog, _
         "Error:" + G_MyClass + "_" + G_MyFunction + ":" + Err.Description)
 
         Resume done_
@@ -629,7 +629,7 @@ done_:
 err_:
         G_MyFunction = System.Reflection.MethodBase.GetCurrentMethod.Name
         G_MyClass = ""
-        Call Logging.Write_Logging(2, _
+        Call Logging.Write_Logging(T_wLog.ErrLog, _
         "Error:" + G_MyClass + "_" + G_MyFunction + ":" + Err.Description)
 
         Resume done_
@@ -716,7 +716,7 @@ done_:
 err_:
         G_MyFunction = System.Reflection.MethodBase.GetCurrentMethod.Name
         G_MyClass = ""
-        Call Logging.Write_Logging(2, _
+        Call Logging.Write_Logging(T_wLog.ErrLog, _
     "Error:" + G_MyClass + "_" + G_MyFunction + ":" + Err.Description)
 
         Resume done_
@@ -823,7 +823,7 @@ done_:
 err_:
         G_MyFunction = System.Reflection.MethodBase.GetCurrentMethod.Name
         G_MyClass = ""
-        Call Logging.Write_Logging(2, _
+        Call Logging.Write_Logging(T_wLog.ErrLog, _
         "Error:" + G_MyClass + "_" + G_MyFunction + ":" + Err.Description)
 
         Resume done_

@@ -381,7 +381,7 @@ Public Class frmBeLinksCom
     End Sub
     ''' <summary>
     ''' Polls the stream in reads of up to 256 bytes, decoded with the system default code page.
-    ''' After a failure the connection is closed and logged at level 3, and whatever was read so far
+    ''' After a failure the connection is closed and logged to ComLog, and whatever was read so far
     ''' is still handed on below.
     ''' </summary>
     Private Sub DoTCP_DataReceive()
@@ -419,7 +419,7 @@ Public Class frmBeLinksCom
             Call DoTCPClose()
             MsgBox(ex.Message)
 
-            Logging.Write_Logging(3, ex.Message)
+            Logging.Write_Logging(T_wLog.ComLog, ex.Message)
         End Try
         If Rcv = "" Then
             Exit Sub
@@ -461,7 +461,7 @@ Public Class frmBeLinksCom
             Call DoTCPClose()
             MsgBox(ex.Message)
 
-            Logging.Write_Logging(3, ex.Message)
+            Logging.Write_Logging(T_wLog.ComLog, ex.Message)
             rtnCD = -1
 
         End Try
@@ -514,7 +514,7 @@ Public Class frmBeLinksCom
     Public Sub DoDispText(ByVal sMsg As String)
         Dim iLevel As Short
 
-        iLevel = 3
+        iLevel = T_wLog.ComLog
 
         Logging.Write_Logging(iLevel, sMsg)
         Call DoDispData(sMsg + vbCrLf)
