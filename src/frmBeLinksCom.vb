@@ -5,7 +5,7 @@ Public Class frmBeLinksCom
     Dim encSjis As System.Text.Encoding = System.Text.Encoding.GetEncoding("shift-jis")
     Private objNetStream As Net.Sockets.NetworkStream
     Private objTcpClient As Net.Sockets.TcpClient
-    Public GC_TCP As Boolean = True
+    Public G_TCP As Boolean = True
     Private G_MyPath As String
     Private Loc_FirstTime As Long
     Private Loc_Timer_Cnt As Long
@@ -35,14 +35,14 @@ Public Class frmBeLinksCom
     End Sub
     ''' <summary>
     ''' The first send fixes the transport: the combo is disabled afterwards, so later sends keep
-    ''' the same GC_TCP whatever the combo shows.
+    ''' the same G_TCP whatever the combo shows.
     ''' </summary>
     Private Sub DoSelectTcpRs232C()
         If cmbTCPSelect.Enabled = True Then
             If cmbTCPSelect.SelectedIndex = 0 Then
-                GC_TCP = True
+                G_TCP = True
             Else
-                GC_TCP = False
+                G_TCP = False
             End If
         End If
         cmbTCPSelect.Enabled = False
@@ -53,7 +53,7 @@ Public Class frmBeLinksCom
     ''' no-op when it is not open.
     ''' </summary>
     Private Sub frmBeLinksCom_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
-        If GC_TCP = True Then
+        If G_TCP = True Then
             If G_TCPOpenFlag <> 0 Then
                 DoTCPClose()
             End If
@@ -71,7 +71,7 @@ Public Class frmBeLinksCom
         cmbTCPSelect.Items.Add("RS232C")
         cmbTCPSelect.SelectedIndex = 0
         ' Overwritten on the first send, when DoSelectTcpRs232C reads the combo.
-        GC_TCP = False  'RS232C 
+        G_TCP = False  'RS232C 
         Call DoInit()
         G_TCPOpenFlag = 0
         G_strToday = Today
@@ -195,10 +195,10 @@ Public Class frmBeLinksCom
     Private Sub cmsRSOPEN_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmsRSOPEN.Click
         If cmbTCPSelect.Enabled = True Then
             If cmbTCPSelect.SelectedIndex = 0 Then
-                GC_TCP = True
+                G_TCP = True
             Else
                 cmbTCPSelect.SelectedIndex = 1
-                GC_TCP = False
+                G_TCP = False
                 Call DoRSOpen()
                 cmbTCPSelect.Enabled = False
             End If
@@ -487,7 +487,7 @@ Public Class frmBeLinksCom
         Dim Try1 As Integer
         Call DoSelectTcpRs232C()
         Call DoDispSendRecvText(strCmd)
-        If GC_TCP = True Then
+        If G_TCP = True Then
             Try1 = 2
             wk = -1
             Do While Not (wk = 0) And Try1 > 0
