@@ -342,7 +342,7 @@ err_:
     End Sub
 
     ''' <summary>
-    ''' Waavファイル複写
+    ''' Wavファイル複写
     ''' </summary>
     ''' <param name="sFile"></param>
     ''' <param name="dFile"></param>
@@ -370,7 +370,7 @@ err_:
 
 
     ''' <summary>
-    ''' Waavファイル複写
+    ''' Wavファイル複写
     ''' </summary>
     ''' <param name="sFile"></param>
     ''' <param name="dDrive"></param>
@@ -441,7 +441,7 @@ done_:
         ' These are set after done_, so both outputs are filled on success, on error and when the
         ' path does not exist. In the last case they read "00:00:00" and "0%".
         ret1 = DoGetTimeFormatForSec(0, lRet)
-        ret2 = CStr(Format(lRetB, "0")) + "%"
+        ret2 = Format(lRetB, "0") + "%"
 
         On Error GoTo 0
         Exit Sub
