@@ -7,8 +7,6 @@ Public Class frmBeLinksCom
     Private objTcpClient As Net.Sockets.TcpClient
     Public G_TCP As Boolean = True
     Private G_MyPath As String
-    Private Loc_FirstTime As Long
-    Private Loc_Timer_Cnt As Long
     Public G_ConnectRS232C_Port As String
     Public G_RS232CBaudRate As Long
     Public G_RS232CDataBits As Long
@@ -26,10 +24,6 @@ Public Class frmBeLinksCom
 
     Private Const C_TCP_EVENT As String = "#TCPEVENT#"
     Private Loc_TMRAUTO_Cnt As Integer = 0
-
-    Private Loc_X As Long
-    Private Loc_Y As Long
-
 
     Private Sub frmBeLinksCom_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
     End Sub
