@@ -309,9 +309,6 @@ Module KSPBAS1
                 'ダブルコートの次を見つける。
                 'ダブルコートがブランク""の時には、EndQLoc=QuoteLoc
                 EndQLoc = InStr(QuoteLoc, lin, """")
-                If EndQLoc = QuoteLoc Then
-                    Out = ""
-                End If
                 If EndQLoc >= QuoteLoc Then
                     '以下は、XXXXX"" ABC,などのケース
                     Out = Mid$(lin, QuoteLoc, EndQLoc - QuoteLoc)
