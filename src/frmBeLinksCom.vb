@@ -506,11 +506,7 @@ Public Class frmBeLinksCom
         ListBox1.SetSelected(ListBox1.Items.Count - 1, True)
     End Sub
     Public Sub DoDispText(ByVal sMsg As String)
-        Dim iLevel As Short
-
-        iLevel = T_wLog.ComLog
-
-        Logging.Write_Logging(iLevel, sMsg)
+        Logging.Write_Logging(T_wLog.ComLog, sMsg)
         Call DoDispData(sMsg + vbCrLf)
     End Sub
     ''' <summary>
